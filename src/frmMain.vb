@@ -16,6 +16,7 @@ Public Class frmMain
 
     Protected license As QLM.LicenseValidator
     Dim computerID As String
+    Dim strSelectedObject As String
 
     ''' <summary>
     ''' A new worker is assigned on each query click. Because these fields are WithEvents, the
@@ -58,7 +59,9 @@ Public Class frmMain
     End Function
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        ' The form is shown first so the licence dialog, which this form owns, opens over it.
+        ' The form is shown first so the licence dialog, which this form owns, opens over it. Mono
+        ' puts a form on screen only after its Load, so it is hidden first for Show to take effect.
+        Me.Visible = False
         Me.Show()
         If Not VerifyLicense() Then
             Me.Close()
@@ -228,7 +231,7 @@ Public Class frmMain
             Searcher.SearchRoot = New DirectoryEntry("")
             Searcher.PageSize = "1000"
             ' Unlike the full report, entries whose accountExpires equals 0 are left out here.
-            Searcher.Filter = "(&(objectclass=user)(objectcategory=person)(!accountExpires=0))"
+            Searcher.Filter = "(&(objectclass=user)(objectcategory=person)(!(accountExpires=0)))"
             Searcher.SearchScope = SearchScope.Subtree
             Results = Searcher.FindAll()
             UserList = New ArrayList
@@ -353,13 +356,13 @@ Public Class frmMain
 
                 With user
                     'reset password to zero
-                    user.Properties("pwdLastSet").Value = 0
+                    user.Properties("pwdLastSet").Value = "0"
                     ' Each value needs its own commit. Writing -1 into the property cache before
                     ' committing would overwrite the 0, and only one value would reach the
                     ' directory.
                     user.CommitChanges()
                     'set password to -1 to extend password expiration by "x" number of days, which is defined in Group Policy
-                    user.Properties("pwdLastSet").Value = -1
+                    user.Properties("pwdLastSet").Value = "-1"
                     user.CommitChanges()
                 End With
 
