@@ -143,8 +143,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         ''' <summary>Makes the columns from the first bound item when there are none, then shows the rows.</summary>
         Friend Sub RefreshData()
-            If Columns.Count = 0 AndAlso AllRows().Count > 0 Then
-                For Each p In AllRows()(0).GetType().GetProperties()
+            Dim first = AllRows().FirstOrDefault()
+            If Columns.Count = 0 AndAlso first IsNot Nothing Then
+                For Each p In first.GetType().GetProperties()
                     Columns.Add(New GridColumn With {.FieldName = p.Name, .Caption = Regex.Replace(p.Name, "(?<=[a-z])(?=[A-Z])", " ")})
                 Next
             End If
