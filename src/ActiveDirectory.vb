@@ -5,11 +5,12 @@ Module ActiveDirectory
 
     ''' <summary>
     ''' The domain's maximum password age (maxPwdAge on the domain root), as a positive span. The
-    ''' directory stores it as a negative count of 100-nanosecond intervals.
+    ''' directory stores it as a negative count of 100-nanosecond intervals; a search result gives it
+    ''' as a number, where DirectoryEntry.Properties would give a COM large integer on Windows.
     ''' </summary>
     Public Function GetMaxPasswordAge() As TimeSpan
-        Dim domain As New DirectoryEntry("")
-        Return TimeSpan.FromTicks(Math.Abs(CLng(domain.Properties("maxPwdAge").Value)))
+        Dim searcher As New DirectorySearcher(New DirectoryEntry(""), "(objectClass=*)", {"maxPwdAge"}, SearchScope.Base)
+        Return TimeSpan.FromTicks(Math.Abs(CLng(searcher.FindOne().Properties("maxPwdAge")(0))))
     End Function
 
     ''' <summary>
