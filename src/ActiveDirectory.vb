@@ -9,8 +9,9 @@ Module ActiveDirectory
     ''' as a number, where DirectoryEntry.Properties would give a COM large integer on Windows.
     ''' </summary>
     Public Function GetMaxPasswordAge() As TimeSpan
-        Dim searcher As New DirectorySearcher(New DirectoryEntry(""), "(objectClass=*)", {"maxPwdAge"}, SearchScope.Base)
-        Return TimeSpan.FromTicks(Math.Abs(CLng(searcher.FindOne().Properties("maxPwdAge")(0))))
+        Using root As New DirectoryEntry(""), searcher As New DirectorySearcher(root, "(objectClass=*)", {"maxPwdAge"}, SearchScope.Base)
+            Return TimeSpan.FromTicks(Math.Abs(CLng(searcher.FindOne().Properties("maxPwdAge")(0))))
+        End Using
     End Function
 
     ''' <summary>

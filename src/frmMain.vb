@@ -136,6 +136,7 @@ Public Class frmMain
                 strDescription = ""
                 strOU = ""
                 strDistinguishedName = ""
+                dtmPasswordExpirationTime = Nothing
 
                 If Result.Properties.Contains("name") Then _
                         strName = Result.Properties("name")(0)
@@ -160,11 +161,16 @@ Public Class frmMain
                 End If
                 UserList.Add(New Report_Users_PasswordExpirationTime(strName, strGivenName, strInitials, strSN, strDescription, dtmPasswordExpirationTime, strOU, strDistinguishedName))
 
-                ' The same list object is passed every time. ProgressChanged rebinds the grid to
-                ' it, so the grid grows while the search runs.
-                ReportUsersPasswordExpirationTimeWorker.ReportProgress(intProgress, UserList)
+                ' A copy of the list is passed every time, so the grid never reads a list that this
+                ' thread still adds to. ProgressChanged rebinds the grid to it, so the grid grows
+                ' while the search runs.
+                ReportUsersPasswordExpirationTimeWorker.ReportProgress(intProgress, UserList.Clone())
 
             Next
+            ' Releases the directory handles that the search holds.
+            Results.Dispose()
+            Searcher.Dispose()
+            Searcher.SearchRoot.Dispose()
 
         Catch ex As Exception
             ' A failure ends the loop, but rows already reported stay in the grid and the
@@ -247,6 +253,8 @@ Public Class frmMain
                 strDescription = ""
                 strOU = ""
                 strDistinguishedName = ""
+                ' Without pwdLastSet there is no computed expiry, and the account is not listed.
+                dtmPasswordExpirationTime = Date.MaxValue
 
                 If Result.Properties.Contains("name") Then _
                         strName = Result.Properties("name")(0)
@@ -272,12 +280,14 @@ Public Class frmMain
                 If dtmPasswordExpirationTime <= Now Then
 
                     UserList.Add(New Report_Users_PasswordExpirationTime(strName, strGivenName, strInitials, strSN, strDescription, dtmPasswordExpirationTime, strOU, strDistinguishedName))
-                    ReportUsersPasswordExpiredWorker.ReportProgress(intProgress, UserList)
+                    ReportUsersPasswordExpiredWorker.ReportProgress(intProgress, UserList.Clone())
 
                 End If
 
             Next
-
+            Results.Dispose()
+            Searcher.Dispose()
+            Searcher.SearchRoot.Dispose()
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -400,9 +410,8 @@ Public Class frmMain
 
         SaveFileDialog1.Filter = "Excel Document|*.xls"
         SaveFileDialog1.Title = "Save a XLS File"
-        SaveFileDialog1.ShowDialog()
 
-        If SaveFileDialog1.FileName <> "" Then
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
             Dim str As String
             str = SaveFileDialog1.FileName
             ' Exports the grid view, so its current columns are what the file contains.
@@ -416,9 +425,8 @@ Public Class frmMain
 
         SaveFileDialog1.Filter = "Comma Separated Values File|*.csv"
         SaveFileDialog1.Title = "Save a CSV File"
-        SaveFileDialog1.ShowDialog()
 
-        If SaveFileDialog1.FileName <> "" Then
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
 
             Dim str As String
             str = SaveFileDialog1.FileName
@@ -432,9 +440,8 @@ Public Class frmMain
 
         SaveFileDialog1.Filter = "Portable Document Format|*.pdf"
         SaveFileDialog1.Title = "Save a PDF File"
-        SaveFileDialog1.ShowDialog()
 
-        If SaveFileDialog1.FileName <> "" Then
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
 
             Dim str As String
             str = SaveFileDialog1.FileName

@@ -155,7 +155,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private Function AllRows() As List(Of Object)
             Dim rows As New List(Of Object)
             Dim list = TryCast(GridControl.DataSource, IList)
-            ' Read by index: the list may still grow on a background worker while it is shown.
             If list IsNot Nothing Then
                 For i = 0 To list.Count - 1
                     rows.Add(list(i))

@@ -3,19 +3,26 @@
 ''' </summary>
 Public Class ExportTests
 
-    ''' <summary>Clicks an export item and answers its save dialog with a new file; returns the dialog's title and the file.</summary>
-    Private Shared Function Export(form As frmMain, item As DevExpress.XtraBars.BarItem, extension As String) As (Title As String, Path As String)
+    ''' <summary>Clicks an export item and answers its save dialog with a new file and the button; returns the dialog's title and the file.</summary>
+    Private Shared Function Export(form As frmMain, item As DevExpress.XtraBars.BarItem, extension As String, Optional button As String = "openSaveButton") As (Title As String, Path As String)
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & extension)
         Dim title = ""
         WhenShown(Of Form)(Sub(dialog)
                                title = dialog.Text
                                Dim part = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form.SaveFileDialog1)
                                CType(part("fileNameComboBox"), ComboBox).Text = file
-                               CType(part("openSaveButton"), Button).PerformClick()
+                               CType(part(button), Button).PerformClick()
                            End Sub)
         item.PerformClick()
         Return (title, file)
     End Function
+
+    ''' <summary>Deletes the exported file, then cancels the same export: the file must not come back.</summary>
+    Private Shared Sub AssertCancelWritesNothing(form As frmMain, item As DevExpress.XtraBars.BarItem, earlier As String)
+        File.Delete(earlier)
+        Export(form, item, IO.Path.GetExtension(earlier), "cancelButton")
+        Assert.False(File.Exists(earlier))
+    End Sub
 
     Private Shared Function ListedForm() As frmMain
         Dim form As New frmMain
@@ -37,6 +44,7 @@ Public Class ExportTests
                 Assert.Equal(4, lines.Length)
                 Assert.Single(lines, Function(l) l.StartsWith("John Q. Doe,John,Q.,Doe,""Sales lead, """"East"""""",") AndAlso
                                                  l.EndsWith(",Sales,""CN=John Q. Doe,OU=East,OU=Sales,DC=example,DC=test"""))
+                AssertCancelWritesNothing(form, form.BarButtonItem3, csv.Path)
             End Sub)
     End Sub
 
@@ -54,6 +62,7 @@ Public Class ExportTests
                     Assert.Equal(ReportTests.Grid(form).Rows.Count, sheet.LastRowNum)
                     Assert.Contains("Carl Green", Enumerable.Range(1, sheet.LastRowNum).Select(Function(r) sheet.GetRow(r).GetCell(0).StringCellValue))
                 End Using
+                AssertCancelWritesNothing(form, form.BarButtonItem2, xls.Path)
             End Sub)
     End Sub
 
@@ -72,6 +81,7 @@ Public Class ExportTests
                 Assert.Contains("Given Name", text)
                 Assert.Contains("John Q. Doe", text)
                 Assert.Contains("Carl Green", text)
+                AssertCancelWritesNothing(form, form.BarButtonItem4, pdf.Path)
             End Sub)
     End Sub
 

@@ -8,7 +8,12 @@ Public Class ReportTests
     Friend Shared Function Query(form As frmMain, item As DevExpress.XtraBars.BarItem) As List(Of Dictionary(Of String, String))
         item.PerformClick()
         Assert.True(Application.OpenForms.OfType(Of WaitForm1)().Any())
+        ' Each update must hand the grid the rows found so far, which the search then leaves unchanged.
+        Dim bound As New List(Of IList)
+        Dim worker = GetType(frmMain).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Select(Function(f) TryCast(f.GetValue(form), ComponentModel.BackgroundWorker)).Single(Function(w) w IsNot Nothing AndAlso w.IsBusy)
+        AddHandler worker.ProgressChanged, Sub(sender, e) bound.Add(CType(e.UserState, IList))
         Assert.True(PumpUntil(Function() form.gcReports.Enabled))
+        Assert.Equal(Enumerable.Range(1, bound.Count), bound.Select(Function(rows) rows.Count))
         Return Grid(form).Rows.Cast(Of DataGridViewRow)().Select(
             Function(row) row.Cells.Cast(Of DataGridViewCell)().ToDictionary(Function(c) c.OwningColumn.Name, Function(c) CStr(c.Value))).ToList()
     End Function
