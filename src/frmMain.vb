@@ -94,7 +94,6 @@ Public Class frmMain
         Dim Result As SearchResult
         Dim Results As SearchResultCollection
         Dim Searcher As DirectorySearcher
-        Dim strUsersPasswordExpired As String
         Dim strAccountPasswordExpirationDate As String
         Dim strName As String
         Dim strGivenName As String
@@ -121,7 +120,6 @@ Public Class frmMain
             Searcher.SearchScope = SearchScope.Subtree
             Results = Searcher.FindAll()
             UserList = New ArrayList
-            strUsersPasswordExpired = ""
             ' Read once before the loop because every account gets the same age added.
             strAccountPasswordExpirationDate = GetMaxPasswordAge.TotalDays.ToString
 
@@ -218,7 +216,6 @@ Public Class frmMain
         Dim Result As SearchResult
         Dim Results As SearchResultCollection
         Dim Searcher As DirectorySearcher
-        Dim strUsersPasswordExpired As String
         Dim strAccountPasswordExpirationDate As String
 
         Dim strName As String
@@ -241,7 +238,6 @@ Public Class frmMain
             Searcher.SearchScope = SearchScope.Subtree
             Results = Searcher.FindAll()
             UserList = New ArrayList
-            strUsersPasswordExpired = ""
             strAccountPasswordExpirationDate = GetMaxPasswordAge.TotalDays.ToString
 
             For Each Result In Results
