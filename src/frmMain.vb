@@ -94,7 +94,7 @@ Public Class frmMain
         Dim Result As SearchResult
         Dim Results As SearchResultCollection
         Dim Searcher As DirectorySearcher
-        Dim strAccountPasswordExpirationDate As String
+        Dim dblMaxPasswordAgeDays As Double
         Dim strName As String
         Dim strGivenName As String
         Dim strInitials As String
@@ -121,7 +121,7 @@ Public Class frmMain
             Results = Searcher.FindAll()
             UserList = New ArrayList
             ' Read once before the loop because every account gets the same age added.
-            strAccountPasswordExpirationDate = GetMaxPasswordAge.TotalDays.ToString
+            dblMaxPasswordAgeDays = GetMaxPasswordAge.TotalDays
 
             For Each Result In Results
 
@@ -151,7 +151,7 @@ Public Class frmMain
                     ' pwdLastSet is a file time, converted here to local time, and the maximum age
                     ' in days is added to it. With a 42-day maximum age, a password set 40 days
                     ' ago shows as expiring in 2 days.
-                    dtmPasswordExpirationTime = DateAdd("d", CDbl(strAccountPasswordExpirationDate), DateTime.FromFileTime(Result.Properties("pwdLastSet")(0)))
+                    dtmPasswordExpirationTime = DateAdd("d", dblMaxPasswordAgeDays, DateTime.FromFileTime(Result.Properties("pwdLastSet")(0)))
                 End If
                 If Result.Properties.Contains("distinguishedname") Then
                     strDistinguishedName = Result.Properties("distinguishedname")(0)
@@ -216,7 +216,7 @@ Public Class frmMain
         Dim Result As SearchResult
         Dim Results As SearchResultCollection
         Dim Searcher As DirectorySearcher
-        Dim strAccountPasswordExpirationDate As String
+        Dim dblMaxPasswordAgeDays As Double
 
         Dim strName As String
         Dim strGivenName As String
@@ -238,7 +238,7 @@ Public Class frmMain
             Searcher.SearchScope = SearchScope.Subtree
             Results = Searcher.FindAll()
             UserList = New ArrayList
-            strAccountPasswordExpirationDate = GetMaxPasswordAge.TotalDays.ToString
+            dblMaxPasswordAgeDays = GetMaxPasswordAge.TotalDays
 
             For Each Result In Results
 
@@ -264,7 +264,7 @@ Public Class frmMain
                     strDescription = Result.Properties("description")(0)
 
                 If Result.Properties.Contains("pwdLastSet") Then
-                    dtmPasswordExpirationTime = DateAdd("d", CDbl(strAccountPasswordExpirationDate), DateTime.FromFileTime(Result.Properties("pwdLastSet")(0)))
+                    dtmPasswordExpirationTime = DateAdd("d", dblMaxPasswordAgeDays, DateTime.FromFileTime(Result.Properties("pwdLastSet")(0)))
                 End If
                 If Result.Properties.Contains("distinguishedname") Then
                     strDistinguishedName = Result.Properties("distinguishedname")(0)
