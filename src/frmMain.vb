@@ -113,7 +113,7 @@ Public Class frmMain
             Searcher.SearchRoot = New DirectoryEntry("")
             ' A nonzero page size makes the search page through the results. Without it, a domain
             ' with more users than the server's per-query limit would be listed only in part.
-            Searcher.PageSize = "1000"
+            Searcher.PageSize = 1000
             ' objectcategory=person leaves out computer accounts, which also have
             ' objectclass=user.
             Searcher.Filter = "(&(objectclass=user)(objectcategory=person))"
@@ -232,7 +232,7 @@ Public Class frmMain
 
             Searcher = New System.DirectoryServices.DirectorySearcher()
             Searcher.SearchRoot = New DirectoryEntry("")
-            Searcher.PageSize = "1000"
+            Searcher.PageSize = 1000
             ' Unlike the full report, entries whose accountExpires equals 0 are left out here.
             Searcher.Filter = "(&(objectclass=user)(objectcategory=person)(!(accountExpires=0)))"
             Searcher.SearchScope = SearchScope.Subtree
