@@ -408,10 +408,8 @@ Public Class frmMain
         SaveFileDialog1.Title = "Save a XLS File"
 
         If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
-            Dim str As String
-            str = SaveFileDialog1.FileName
             ' Exports the grid view, so its current columns are what the file contains.
-            gvReports.ExportToXls(str)
+            gvReports.ExportToXls(SaveFileDialog1.FileName)
 
         End If
 
@@ -424,9 +422,7 @@ Public Class frmMain
 
         If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
 
-            Dim str As String
-            str = SaveFileDialog1.FileName
-            gvReports.ExportToCsv(str)
+            gvReports.ExportToCsv(SaveFileDialog1.FileName)
 
         End If
 
@@ -439,9 +435,7 @@ Public Class frmMain
 
         If SaveFileDialog1.ShowDialog() = DialogResult.OK AndAlso SaveFileDialog1.FileName <> "" Then
 
-            Dim str As String
-            str = SaveFileDialog1.FileName
-            gvReports.ExportToPdf(str)
+            gvReports.ExportToPdf(SaveFileDialog1.FileName)
 
         End If
 
